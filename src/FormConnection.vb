@@ -299,7 +299,7 @@ Public Class FormConnection
     End Sub
 
     Private Sub butBuyWebSol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butRequestCode.Click
-        Dim f As New FormSubDomain(m_proj)
+        Dim f As New FormDemoWiz(m_proj)
         Dim res As DialogResult = f.ShowDialog
         If res = Windows.Forms.DialogResult.OK Then
             m_server = f.m_server

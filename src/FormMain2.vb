@@ -5,6 +5,121 @@ Imports Microsoft.Win32
 Imports System.Threading
 
 ''' <summary>
+''' The upload dialog: the local folder, the connections, the date filter; Upload sends the folder's
+''' files by FTP to the selected connection.
+''' </summary>
+Public Class FormMain2
+    Public m_hosting As DALSATIXHosting
+    Private m_licence As LMHypAppWRP10.CLMLicence
+    Private m_resman As New Resources.ResourceManager("GALLETO.strings", GetType(FormMain2).Assembly)
+
+    Public Sub New(hosting As DALSATIXHosting, licence As LMHypAppWRP10.CLMLicence)
+        InitializeComponent()
+        m_hosting = hosting
+        m_licence = licence
+        FillServers(Nothing)
+    End Sub
+
+    ''' <summary>Lists m_hosting.m_servers and selects the given one, or else the default connection.</summary>
+    Private Sub FillServers(selected As DALSATIXHostingServer)
+        ComboBox1.Items.Clear()
+        For Each server As DALSATIXHostingServer In m_hosting.m_servers
+            ComboBox1.Items.Add(server)
+            If server Is selected OrElse (selected Is Nothing AndAlso server.displayName = m_hosting.m_defaultCon) Then
+                ComboBox1.SelectedItem = server
+            End If
+        Next
+    End Sub
+
+    Private Sub chkDatetimeFilter_CheckedChanged(sender As Object, e As EventArgs) Handles chkDatetimeFilter.CheckedChanged
+        dtDate.Enabled = chkDatetimeFilter.Checked
+        dtTime.Enabled = chkDatetimeFilter.Checked
+    End Sub
+
+    Private Sub butNew_Click(sender As Object, e As EventArgs) Handles butNew.Click
+        Dim folder As String = m_hosting.GetDefaultRemoteFolder()
+        EditServer(New DALSATIXHostingServer("", "", "ftp://", 21, "", "", folder, folder, ConnectionType.WEBSOLUTION, Date.MinValue), Nothing)
+    End Sub
+
+    Private Sub butEdit_Click(sender As Object, e As EventArgs) Handles butEdit.Click
+        If ComboBox1.SelectedItem IsNot Nothing Then
+            EditServer(ComboBox1.SelectedItem, ComboBox1.SelectedItem)
+        End If
+    End Sub
+
+    ''' <summary>After OK the dialog's server takes the place of the edited one, or is added.</summary>
+    Private Sub EditServer(server As DALSATIXHostingServer, edited As DALSATIXHostingServer)
+        Dim dlg As New FormConnection(server, m_hosting.m_proj, True, m_hosting)
+        If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
+        Dim index As Integer = m_hosting.m_servers.IndexOf(edited)
+        If index >= 0 Then
+            m_hosting.m_servers(index) = dlg.m_server
+        Else
+            m_hosting.m_servers.Add(dlg.m_server)
+        End If
+        FillServers(dlg.m_server)
+    End Sub
+
+    Private Sub butUpload_Click(sender As Object, e As EventArgs) Handles butUpload.Click
+        Dim server As DALSATIXHostingServer = ComboBox1.SelectedItem
+        If server Is Nothing Then
+            MsgBox(m_resman.GetString("RES_SELECT1CON"))
+            Return
+        End If
+        Dim since As DateTime = dtDate.Value.Date + dtTime.Value.TimeOfDay
+        Dim host As String = server.host.Trim().TrimEnd("/"c)
+        If Not host.ToLower().StartsWith("ftp://") Then host = "ftp://" & host
+        Dim root As String = host & ":" & server.port & "/" & server.folder.Trim("/"c)
+        Dim localDir As String = Path.GetFullPath(txtLocalDir.Text)
+        Dim made As New List(Of String)
+        Dim sent As Integer = 0
+        Try
+            For Each localFile As String In Directory.GetFiles(localDir, "*", SearchOption.AllDirectories)
+                If chkDatetimeFilter.Checked AndAlso File.GetLastWriteTime(localFile) < since Then Continue For
+                Dim parts As String() = localFile.Substring(localDir.Length).Trim(Path.DirectorySeparatorChar).Split(Path.DirectorySeparatorChar)
+                Dim remote As String = root.TrimEnd("/"c)
+                For i As Integer = 0 To parts.Length - 2
+                    remote &= "/" & parts(i)
+                    If Not made.Contains(remote) Then
+                        MakeFtpDirectory(remote, server)
+                        made.Add(remote)
+                    End If
+                Next
+                Dim request As FtpWebRequest = CreateFtpRequest(remote & "/" & parts(parts.Length - 1), server, WebRequestMethods.Ftp.UploadFile)
+                Using stream As Stream = request.GetRequestStream()
+                    Dim data As Byte() = File.ReadAllBytes(localFile)
+                    stream.Write(data, 0, data.Length)
+                End Using
+                request.GetResponse().Close()
+                sent += 1
+                lblStatus.Text = String.Format("{0} file(s) sent", sent)
+                Application.DoEvents()
+            Next
+            lblStatus.Text = String.Format("Done: {0} file(s) sent", sent)
+        Catch ex As Exception When TypeOf ex Is WebException OrElse TypeOf ex Is IOException
+            lblStatus.Text = String.Format("{0} file(s) sent. Error: {1}", sent, ex.Message)
+        End Try
+    End Sub
+
+    Private Function CreateFtpRequest(url As String, server As DALSATIXHostingServer, method As String) As FtpWebRequest
+        Dim request As FtpWebRequest = CType(WebRequest.Create(url), FtpWebRequest)
+        request.Method = method
+        request.Credentials = New NetworkCredential(server.username, server.password)
+        request.Timeout = 10000
+        Return request
+    End Function
+
+    ''' <summary>Makes a remote folder; one that is there already is no error.</summary>
+    Private Sub MakeFtpDirectory(url As String, server As DALSATIXHostingServer)
+        Try
+            CreateFtpRequest(url, server, WebRequestMethods.Ftp.MakeDirectory).GetResponse().Close()
+        Catch ex As WebException When TypeOf ex.Response Is FtpWebResponse AndAlso
+            CType(ex.Response, FtpWebResponse).StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable
+        End Try
+    End Sub
+End Class
+
+''' <summary>
 ''' One FTP connection as listed in the upload dialog. ToString supplies the text the combo box
 ''' shows.
 ''' </summary>
@@ -49,13 +164,6 @@ Partial Public Class DALSATIXHosting
     Dim m_key As String
     Public m_proj As LMHypAppWRP10.CLMProject
 
-    Private Declare Unicode Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringW" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-    Private Declare Unicode Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringW" (ByVal lpApplicationName As String, _
- ByVal lpKeyName As String, _
- ByVal lpDefault As String, _
- ByVal lpReturnedString As String, _
- ByVal nSize As Integer, _
- ByVal lpFileName As String) As Integer
 
     Public Sub New(serial As String, key As String, proj As LMHypAppWRP10.CLMProject)
         m_serial = serial
@@ -411,13 +519,6 @@ End Class
 ''' then persists both the filter and the chosen connection.
 ''' </summary>
 Public Class LMUploader
-    Private Declare Unicode Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringW" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-    Private Declare Unicode Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringW" (ByVal lpApplicationName As String, _
- ByVal lpKeyName As String, _
- ByVal lpDefault As String, _
- ByVal lpReturnedString As String, _
- ByVal nSize As Integer, _
- ByVal lpFileName As String) As Integer
 
 
     Public Sub UploadSite(ByRef parent As Form, kernel As LMHypKernelWrp10.CLMKernel, project As LMHypAppWRP10.CLMProject, ftpOffer As Boolean)
