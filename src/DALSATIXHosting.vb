@@ -3,6 +3,16 @@ Imports Microsoft.Win32
 Partial Public Class DALSATIXHosting
 
     ''' <summary>
+    ''' The vendor's bridge address, with its scheme and host taken from the setting
+    ''' GALLETO_BRIDGE_URL where it is set; its path stays.
+    ''' </summary>
+    Public Shared Function BridgeAddress(url As String) As String
+        Dim bridge As String = Environment.GetEnvironmentVariable("GALLETO_BRIDGE_URL")
+        If String.IsNullOrEmpty(bridge) Then Return url
+        Return bridge.TrimEnd("/"c) & New Uri(url).PathAndQuery
+    End Function
+
+    ''' <summary>
     ''' Reads back what Save writes: the registry list, then [Connection] of galleto.ini into
     ''' m_defaultCon and m_remoteFolder.
     ''' </summary>

@@ -79,7 +79,7 @@ Public Class FormDemoWiz
         postData = postData + "&info[subdomain]=" + Me.txtSubDomain.Text
         postData = postData + "&info[batch]=" + licence.GetBatchNumber().ToString
 
-        Dim request As WebRequest = WebRequest.Create("http://bridge.vendor.example/bridge/wcdemo/requesthostingtrial/" + language)
+        Dim request As WebRequest = WebRequest.Create(DALSATIXHosting.BridgeAddress("http://bridge.vendor.example/bridge/wcdemo/requesthostingtrial/" + language))
         request.Method = "POST"
         Dim byteArray As Byte() = System.Text.Encoding.UTF8.GetBytes(postData)
 

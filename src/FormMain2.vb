@@ -69,15 +69,15 @@ Public Class FormMain2
         Dim since As DateTime = dtDate.Value.Date + dtTime.Value.TimeOfDay
         Dim host As String = server.host.Trim().TrimEnd("/"c)
         If Not host.ToLower().StartsWith("ftp://") Then host = "ftp://" & host
-        Dim root As String = host & ":" & server.port & "/" & server.folder.Trim("/"c)
+        Dim root As String = host & ":" & server.port
         Dim localDir As String = Path.GetFullPath(txtLocalDir.Text)
         Dim made As New List(Of String)
         Dim sent As Integer = 0
         Try
             For Each localFile As String In Directory.GetFiles(localDir, "*", SearchOption.AllDirectories)
                 If chkDatetimeFilter.Checked AndAlso File.GetLastWriteTime(localFile) < since Then Continue For
-                Dim parts As String() = localFile.Substring(localDir.Length).Trim(Path.DirectorySeparatorChar).Split(Path.DirectorySeparatorChar)
-                Dim remote As String = root.TrimEnd("/"c)
+                Dim parts As String() = (server.folder.Trim("/"c) & "/" & localFile.Substring(localDir.Length).Replace(Path.DirectorySeparatorChar, "/"c)).Split(New Char() {"/"c}, StringSplitOptions.RemoveEmptyEntries)
+                Dim remote As String = root
                 For i As Integer = 0 To parts.Length - 2
                     remote &= "/" & parts(i)
                     If Not made.Contains(remote) Then
@@ -293,7 +293,7 @@ Partial Public Class DALSATIXHosting
                 Case Else
                     lang = "en"
             End Select
-            Dim url As String = "https://bridge.example/bridge/wc/getAccountWebsites/" & lang & "/" & m_serial & "/" & m_key
+            Dim url As String = BridgeAddress("https://bridge.example/bridge/wc/getAccountWebsites/" & lang & "/" & m_serial & "/" & m_key)
             ' TLS 1.2 is added to the protocols already enabled, and none are removed.
             ServicePointManager.SecurityProtocol = ServicePointManager.SecurityProtocol Or SecurityProtocolType.Tls12
             Dim request As WebRequest = WebRequest.Create(url)
@@ -372,7 +372,7 @@ Partial Public Class DALSATIXHosting
                 Case Else
                     lang = "en"
             End Select
-            Dim url As String = "https://bridge.example/bridge/wcdemo/activatehostingtrial/" & lang & "/" & code.ToLower
+            Dim url As String = BridgeAddress("https://bridge.example/bridge/wcdemo/activatehostingtrial/" & lang & "/" & code.ToLower)
             ServicePointManager.SecurityProtocol = ServicePointManager.SecurityProtocol Or SecurityProtocolType.Tls12
             Dim request As WebRequest = WebRequest.Create(url)
             request.Timeout = 10000
