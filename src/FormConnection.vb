@@ -253,7 +253,7 @@ Public Class FormConnection
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butBuyNow.Click
-        System.Diagnostics.Process.Start(m_resman.GetString("WEBSOLUTIONURL"))
+        OpenPage(m_resman.GetString("WEBSOLUTIONURL"))
     End Sub
 
     Private Sub LinkLabel3_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
@@ -261,11 +261,11 @@ Public Class FormConnection
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-        System.Diagnostics.Process.Start(m_resman.GetString("LMSOFTHOSTINGURL"))
+        OpenPage(m_resman.GetString("LMSOFTHOSTINGURL"))
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        System.Diagnostics.Process.Start(m_resman.GetString("LMSOFTHOSTINGURL"))
+        OpenPage(m_resman.GetString("LMSOFTHOSTINGURL"))
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butImport.Click

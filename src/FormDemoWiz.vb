@@ -32,7 +32,7 @@ Public Class FormDemoWiz
         End If
 
         stURL = "http://www.vendor.example/sites/" + stLanguage
-        Process.Start(stURL)
+        OpenPage(stURL)
     End Sub
 
     Public Sub New(ByVal proj As LMHypAppWRP10.CLMProject)
