@@ -39,11 +39,12 @@ Public Class Dialogs
             If m_failure IsNot Nothing OrElse (DateTime.Now - m_started).TotalSeconds > 60 Then
                 If m_failure Is Nothing Then m_failure = New TimeoutException(f.Text & " stayed open")
                 f.Close()
-            ElseIf Not f.Visible OrElse m_done.Contains(f) Then
+            ElseIf Not f.Visible Then
             ElseIf f.GetType().Name = "MessageBoxForm" Then
-                m_done.Add(f)
-                Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                ' Closed again at each tick: a message box can miss a close while it opens.
+                If m_done.Add(f) Then Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 f.Close()
+            ElseIf m_done.Contains(f) Then
             ElseIf m_handlers.ContainsKey(f.GetType()) AndAlso m_ready(f.GetType())(f) Then
                 m_done.Add(f)
                 ' Run from the message loop, not inside the tick, so that the handler may open

@@ -116,7 +116,7 @@ Module BridgeServer
     Private Function Quote(value As String) As String
         Dim sb As New Text.StringBuilder("""")
         For Each c As Char In value
-            If c = """"c OrElse c = "\"c Then
+            If c = """"c OrElse c = "\"c OrElse c = "/"c Then
                 sb.Append("\"c).Append(c)
             ElseIf AscW(c) > 126 OrElse AscW(c) < 32 Then
                 sb.Append("\u").Append(AscW(c).ToString("x4"))
