@@ -13,6 +13,22 @@ Public Class UploaderTests
         hosting.Save()
     End Sub
 
+    ' Shows the upload dialog, clicks Upload, then Close; gives what the status showed.
+    Private Shared Function UploadThenClose(show As Action) As String
+        Dim status As String = ""
+        Dim dialogs As New Dialogs()
+        dialogs.Handle(Of FormMain2)(
+            Sub(f)
+                f.butUpload.PerformClick()
+                status = f.lblStatus.Text
+                Assert.True(f.Visible)
+                f.butClose.PerformClick()
+            End Sub)
+        dialogs.Run(show)
+        Assert.Empty(dialogs.Messages)
+        Return status
+    End Function
+
     <Fact>
     Public Sub SavedConnectionsComeBackInTheNextRun()
         Dim host As New Host()
@@ -70,15 +86,7 @@ Public Class UploaderTests
         File.WriteAllText(host.Ini, "[Filter]" & vbLf & "Active=True" & vbLf & "Date=2024-01-01" & vbLf & "Time=00:00:00" & vbLf)
         Dim folder As String = "up" & host.Serial
         SaveConnections(host, Server("Local", "127.0.0.1", "galleto", folder & "/site", ConnectionType.CUSTOM, Nothing))
-        Dim status As String = ""
-        Dim dialogs As New Dialogs()
-        dialogs.Handle(Of FormMain2)(
-            Sub(f)
-                f.butUpload.PerformClick()
-                status = f.lblStatus.Text
-                f.butClose.PerformClick()
-            End Sub)
-        dialogs.Run(Sub() Call New LMUploader().UploadSite(Nothing, host.Kernel, host.Project, True))
+        Dim status As String = UploadThenClose(Sub() Call New LMUploader().UploadSite(Nothing, host.Kernel, host.Project, True))
         Dim remote As String = Path.Combine(Environment.GetEnvironmentVariable("GALLETO_FTP_ROOT"), folder, "site")
         Assert.Equal("new", File.ReadAllText(Path.Combine(remote, "sub", "new.html")))
         Assert.False(File.Exists(Path.Combine(remote, "old.html")))
@@ -95,19 +103,9 @@ Public Class UploaderTests
         hosting.m_defaultCon = "Local"
         Dim dialog As New FormMain2(hosting, host.Kernel.Licence)
         dialog.txtLocalDir.Text = host.Kernel.WebPath
-        Dim status As String = ""
-        Dim dialogs As New Dialogs()
-        dialogs.Handle(Of FormMain2)(
-            Sub(f)
-                f.butUpload.PerformClick()
-                status = f.lblStatus.Text
-                Assert.True(f.Visible)
-                f.butClose.PerformClick()
-            End Sub)
-        dialogs.Run(Sub() dialog.ShowDialog())
+        Dim status As String = UploadThenClose(Sub() dialog.ShowDialog())
         Assert.Contains("(530)", status)
         Assert.Contains("0 file(s) sent", status)
-        Assert.Empty(dialogs.Messages)
         Assert.False(Directory.Exists(Path.Combine(Environment.GetEnvironmentVariable("GALLETO_FTP_ROOT"), folder)))
     End Sub
 End Class
