@@ -71,7 +71,7 @@ Public Class FormMain2
         If Not host.ToLower().StartsWith("ftp://") Then host = "ftp://" & host
         Dim root As String = host & ":" & server.port
         Dim localDir As String = Path.GetFullPath(txtLocalDir.Text)
-        Dim made As New List(Of String)
+        Dim made As New HashSet(Of String)
         Dim sent As Integer = 0
         Try
             For Each localFile As String In Directory.GetFiles(localDir, "*", SearchOption.AllDirectories)
@@ -80,10 +80,7 @@ Public Class FormMain2
                 Dim remote As String = root
                 For i As Integer = 0 To parts.Length - 2
                     remote &= "/" & parts(i)
-                    If Not made.Contains(remote) Then
-                        MakeFtpDirectory(remote, server)
-                        made.Add(remote)
-                    End If
+                    If made.Add(remote) Then MakeFtpDirectory(remote, server)
                 Next
                 Dim request As FtpWebRequest = CreateFtpRequest(remote & "/" & parts(parts.Length - 1), server, WebRequestMethods.Ftp.UploadFile)
                 Using stream As Stream = request.GetRequestStream()

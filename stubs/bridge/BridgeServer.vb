@@ -97,7 +97,10 @@ Module BridgeServer
     Private Function Json(request As HttpListenerRequest, success As Boolean, objects As IEnumerable(Of KeyValuePair(Of String, String())), message As String) As String
         Dim lines As New List(Of String) From {"{", "    ""dalsatix.request"": {", "        ""method"": " & Quote(request.HttpMethod) & ",",
             "        ""path"": " & Quote(request.Url.AbsolutePath), "    },", "    ""success"": " & If(success, "true", "false")}
-        If message IsNot Nothing Then lines.Add("    ""message"": " & Quote(message))
+        If message IsNot Nothing Then
+            lines(lines.Count - 1) &= ","
+            lines.Add("    ""message"": " & Quote(message))
+        End If
         If objects IsNot Nothing Then
             For Each obj As KeyValuePair(Of String, String()) In objects
                 lines(lines.Count - 1) &= ","
@@ -108,7 +111,6 @@ Module BridgeServer
                 lines.Add("    }")
             Next
         End If
-        If message IsNot Nothing Then lines(lines.Count - 2) &= ","
         lines.Add("}")
         Return String.Join(vbLf, lines) & vbLf
     End Function
