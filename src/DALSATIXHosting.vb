@@ -29,7 +29,9 @@ Partial Public Class DALSATIXHosting
                     CStr(subKey.GetValue("host", "")), CInt(subKey.GetValue("port", 21)), CStr(subKey.GetValue("username", "")),
                     g_crypto.Decrypt(CStr(subKey.GetValue("password", "")), "Password"), CStr(subKey.GetValue("folder", "")),
                     CStr(subKey.GetValue("defaultFolder", "")), CType(CInt(subKey.GetValue("type", ConnectionType.CUSTOM)), ConnectionType), creation))
+                subKey.Close()
             Next
+            rKey.Close()
         End If
         If m_proj Is Nothing Then Return
         Dim kernel As LMHypKernelWrp10.CLMKernel = Nothing

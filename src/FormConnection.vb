@@ -13,11 +13,13 @@ Public Class FormConnection
     Private m_proj As CLMProject
     Private m_activated As Boolean = False
     Private m_hosting As DALSATIXHosting
+    Private m_edited As DALSATIXHostingServer
 
     Sub New(ByVal serv As DALSATIXHostingServer, ByVal proj As CLMProject, ByVal enableImport As Boolean, ByVal hosting As DALSATIXHosting)
         InitializeComponent()
         m_hosting = hosting
         m_server = serv
+        m_edited = serv
         m_proj = proj
         Me.Height = 415
         If enableImport Then
@@ -87,10 +89,10 @@ Public Class FormConnection
             MsgBox(m_resman.GetString("RES_NEEDDISPLAYNAME"))
             Exit Sub
         End If
-        ' The name check ignores case and skips the entry being edited by reference. If m_server
-        ' was replaced by an import or fetch, it can clash with itself.
+        ' The name check ignores case and skips the entry being edited by reference, also after
+        ' an import or fetch replaced m_server.
         For Each s As DALSATIXHostingServer In m_hosting.m_servers
-            If s Is m_server Then
+            If s Is m_server Or s Is m_edited Then
             Else
                 If s.displayName.ToUpper = txtDisplayName.Text.ToUpper Then
                     MsgBox(m_resman.GetString("RES_CONALREADYEXISTS"))
@@ -106,7 +108,7 @@ Public Class FormConnection
             MsgBox(m_resman.GetString("RES_PROVIDEDOMAIN"))
             Exit Sub
         End If
-        ' The code is checked again on OK, but only the count of returned servers is used.
+        ' The code is checked again on OK, and the demo server it returns fills the fields.
         If ComboBox1.SelectedIndex = 2 Then
             'Verify the code is good
             If txtCode.Text = "" Then
@@ -119,6 +121,14 @@ Public Class FormConnection
                 MsgBox(hosting.m_lastError, MsgBoxStyle.Exclamation, m_resman.GetString("RES_ERROR"))
                 Exit Sub
             End If
+            Dim demo As DALSATIXHostingServer = CType(hosting.m_servers(0), DALSATIXHostingServer)
+            txtDomain.Text = demo.domain
+            txtHost.Text = demo.host
+            txtPort.Text = demo.port.ToString
+            txtUsername.Text = demo.username
+            txtPassword.Text = demo.password
+            m_server.defaultFolder = demo.defaultFolder
+            m_server.creationDate = demo.creationDate
         End If
         If ComboBox1.SelectedIndex = 1 Then
             Dim sLower As String = txtDomain.Text.ToLower
@@ -275,6 +285,7 @@ Public Class FormConnection
         ' The import dialog is never shown when there is nothing to import.
         If f.ListView1.Items.Count = 0 Then
             MsgBox(m_resman.GetString("RES_NOIMPORTS"))
+            f.Dispose()
             Exit Sub
         End If
         Dim res As DialogResult = f.ShowDialog
@@ -284,6 +295,7 @@ Public Class FormConnection
             m_server = CType(f.ListView1.SelectedItems(0).Tag, DALSATIXHostingServer)
             FillControls()
         End If
+        f.Dispose()
     End Sub
 
     Private Sub butCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butCheck.Click
@@ -305,6 +317,7 @@ Public Class FormConnection
             m_server = f.m_server
             FillControls()
         End If
+        f.Dispose()
     End Sub
 
     ''' <summary>

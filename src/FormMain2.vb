@@ -206,8 +206,10 @@ Partial Public Class DALSATIXHosting
             subKey.SetValue("type", CInt(serv.type))
             ' The creation date is stored as "yyyy-MM-dd". The time part is lost.
             subKey.SetValue("creationDate", serv.creationDate.ToString("yyyy-MM-dd"))
+            subKey.Close()
             i += +1
         Next
+        rKey.Close()
         Dim kernel As LMHypKernelWrp10.CLMKernel
         m_proj.GetKernel(kernel)
         ' ScnPath is joined without a separator, so it must already end with one.
@@ -343,8 +345,8 @@ Partial Public Class DALSATIXHosting
             Catch webex As WebException
             End Try
         Finally
-            ' The wait form is hidden even when parsing throws.
-            frm.Hide()
+            ' The wait form is disposed even when parsing throws.
+            frm.Dispose()
         End Try
     End Sub
 
@@ -418,7 +420,7 @@ Partial Public Class DALSATIXHosting
                 m_lastError = webex.Message
             End Try
         Finally
-            frm.Hide()
+            frm.Dispose()
         End Try
     End Sub
 
@@ -436,7 +438,7 @@ Partial Public Class DALSATIXHosting
             ' whose quoted key becomes the domain, except the "dalsatix.request" object.
             If line.EndsWith(": {") And line.Contains("dalsatix.request") = False Then
                 Dim domain As String = line.Trim(""""c, " "c, ":"c, "{"c)
-                Dim creation As DateTime
+                Dim creation As DateTime = Nothing
                 Dim username As String = ""
                 Dim password As String = ""
                 Dim host As String = ""

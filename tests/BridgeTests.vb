@@ -94,6 +94,19 @@ Public Class BridgeTests
         Assert.Equal((subdomain & ".webhost.example", ConnectionType.TRIAL, "127.0.0.1", 21, "galleto", "galleto", "demo/" & subdomain, Date.Today),
                      (server.domain, server.type, server.host, server.port, server.username, server.password, server.folder, server.creationDate))
 
+        ' OK on the demo type without Check takes the demo server the code fetches.
+        Dim edited As New DALSATIXHostingServer("Old demo", "old.webhost.example", "ftp://old.example", 2121, "old", "oldpass", "www", "www", ConnectionType.TRIAL, New Date(2020, 1, 1))
+        dialogs = New Dialogs()
+        dialogs.Handle(Of FormConnection)(
+            Sub(c)
+                c.txtCode.Text = code
+                c.ButOK.PerformClick()
+            End Sub, Function(c) c.ComboBox1.SelectedIndex >= 0)
+        dialogs.Run(Sub() result = New FormConnection(edited, host.Project, False, host.NewHosting()).ShowDialog())
+        Assert.Equal(DialogResult.OK, result)
+        Assert.Equal((subdomain & ".webhost.example", "127.0.0.1", 21, "galleto", "galleto", "demo/" & subdomain, Date.Today),
+                     (edited.domain, edited.host, edited.port, edited.username, edited.password, edited.defaultFolder, edited.creationDate))
+
         Dim wrong As DALSATIXHosting = host.NewHosting()
         wrong.FetchDemoHosting("nosuchcode")
         Assert.Empty(wrong.m_servers)
