@@ -172,6 +172,7 @@ Public Class FormDemoWiz
 
 
         End If
+        dlg.Dispose()
 
     End Sub
 End Class

@@ -49,15 +49,16 @@ Public Class FormMain2
 
     ''' <summary>After OK the dialog's server takes the place of the edited one, or is added.</summary>
     Private Sub EditServer(server As DALSATIXHostingServer, edited As DALSATIXHostingServer)
-        Dim dlg As New FormConnection(server, m_hosting.m_proj, True, m_hosting)
-        If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
-        Dim index As Integer = m_hosting.m_servers.IndexOf(edited)
-        If index >= 0 Then
-            m_hosting.m_servers(index) = dlg.m_server
-        Else
-            m_hosting.m_servers.Add(dlg.m_server)
-        End If
-        FillServers(dlg.m_server)
+        Using dlg As New FormConnection(server, m_hosting.m_proj, True, m_hosting)
+            If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
+            Dim index As Integer = m_hosting.m_servers.IndexOf(edited)
+            If index >= 0 Then
+                m_hosting.m_servers(index) = dlg.m_server
+            Else
+                m_hosting.m_servers.Add(dlg.m_server)
+            End If
+            FillServers(dlg.m_server)
+        End Using
     End Sub
 
     Private Sub butUpload_Click(sender As Object, e As EventArgs) Handles butUpload.Click
@@ -602,6 +603,7 @@ Public Class LMUploader
         ' This runs after the filter keys are written. It writes the registry connections and
         ' the Connection section of the same galleto.ini.
         frm.m_hosting.Save()
+        frm.Dispose()
 
 
     End Sub
