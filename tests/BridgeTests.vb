@@ -101,7 +101,7 @@ Public Class BridgeTests
             Sub(c)
                 c.txtCode.Text = code
                 c.ButOK.PerformClick()
-            End Sub, Function(c) c.ComboBox1.SelectedIndex >= 0)
+            End Sub, ConnectionTests.Filled)
         dialogs.Run(Sub() result = New FormConnection(edited, host.Project, False, host.NewHosting()).ShowDialog())
         Assert.Equal(DialogResult.OK, result)
         Assert.Equal((subdomain & ".webhost.example", "127.0.0.1", 21, "galleto", "galleto", "demo/" & subdomain, Date.Today),

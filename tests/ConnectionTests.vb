@@ -3,7 +3,7 @@ Public Class ConnectionTests
     Private Shared ReadOnly Strings As New Resources.ResourceManager("GALLETO.strings", GetType(FormMain2).Assembly)
 
     ' FormConnection fills itself when first activated.
-    Private Shared ReadOnly Filled As Func(Of FormConnection, Boolean) = Function(c) c.ComboBox1.SelectedIndex >= 0
+    Friend Shared ReadOnly Filled As Func(Of FormConnection, Boolean) = Function(c) c.ComboBox1.SelectedIndex >= 0
 
     <Fact>
     Public Sub NewAndEditInTheUploadDialogPutTheFieldsIntoTheList()
