@@ -238,7 +238,7 @@ Public Class FormConnection
     ''' Server details are looked up by domain. FillControls runs for each match, so with duplicate
     ''' domains the last match wins.
     ''' </summary>
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim k As CLMKernel = Nothing
         m_proj.GetKernel(k)
         Dim l As CLMLicence = LMWebCreatorKernelRes10.VBHelpers.GetLicence(k)
@@ -262,7 +262,7 @@ Public Class FormConnection
         End If
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butBuyNow.Click
+    Private Sub butBuyNow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butBuyNow.Click
         OpenPage(m_resman.GetString("WEBSOLUTIONURL"))
     End Sub
 
@@ -278,7 +278,7 @@ Public Class FormConnection
         OpenPage(m_resman.GetString("LMSOFTHOSTINGURL"))
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butImport.Click
+    Private Sub butImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butImport.Click
         Dim k As CLMKernel = Nothing
         m_proj.GetKernel(k)
         Dim f As New FormImportedConnections(m_proj, k)
@@ -310,7 +310,7 @@ Public Class FormConnection
         FillControls()
     End Sub
 
-    Private Sub butBuyWebSol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butRequestCode.Click
+    Private Sub butRequestCode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butRequestCode.Click
         Dim f As New FormDemoWiz(m_proj)
         Dim res As DialogResult = f.ShowDialog
         If res = Windows.Forms.DialogResult.OK Then
