@@ -19,13 +19,13 @@ Public Class FormDemoWiz
 
 #End Region
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linklabelMoreInfo.LinkClicked
+    Private Sub linklabelMoreInfo_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linklabelMoreInfo.LinkClicked
 
         Dim stLanguage As String = "en"
         Dim stURL As String
-        Dim stMicrosoftFix As String = System.Threading.Thread.CurrentThread.CurrentUICulture.TwoLetterISOLanguageName
+        Dim stUILanguage As String = System.Threading.Thread.CurrentThread.CurrentUICulture.TwoLetterISOLanguageName
         ' The info page is opened in French or English only.
-        If (stMicrosoftFix = "fr") Then
+        If (stUILanguage = "fr") Then
             stLanguage = "fr"
         Else
             stLanguage = "en"
