@@ -7,12 +7,12 @@ Public Class FormImportedConnections
 
         Dim lic As LMHypAppWRP10.CLMLicence = LMWebCreatorKernelRes10.VBHelpers.GetLicence(kern)
         Dim bSvalid As Integer = lic.IsValid(0)
-        Dim soft As New GALLETO.DALSATIXHosting(lic.GetSerialNumber(), lic.GetActivationKey(), proj)
+        Dim hosting As New GALLETO.DALSATIXHosting(lic.GetSerialNumber(), lic.GetActivationKey(), proj)
 
 
 
-        soft.LoadFTPCopyDirConnection()
-        For Each serv As GALLETO.DALSATIXHostingServer In soft.m_servers
+        hosting.LoadFTPCopyDirConnection()
+        For Each serv As GALLETO.DALSATIXHostingServer In hosting.m_servers
             ' The first column is the source label. The four sub-items must follow the column
             ' order: host, port, user, folder.
             With ListView1.Items.Add("FTPCopyDir")
@@ -27,10 +27,10 @@ Public Class FormImportedConnections
         Next
         ' A new list before each load, so the next loop lists only what that load adds, under its
         ' own source label.
-        soft.m_servers = New ArrayList
+        hosting.m_servers = New ArrayList
 
-        soft.LoadProjectConnection()
-        For Each serv As GALLETO.DALSATIXHostingServer In soft.m_servers
+        hosting.LoadProjectConnection()
+        For Each serv As GALLETO.DALSATIXHostingServer In hosting.m_servers
             With ListView1.Items.Add("FTP Site Uploader")
                 .SubItems.Add(serv.host)
                 .SubItems.Add(serv.port.ToString)
@@ -39,11 +39,11 @@ Public Class FormImportedConnections
                 .Tag = serv
             End With
         Next
-        soft.m_servers = New ArrayList
-        soft.LoadSiteManagerServers()
+        hosting.m_servers = New ArrayList
+        hosting.LoadSiteManagerServers()
 
 
-        For Each serv As GALLETO.DALSATIXHostingServer In soft.m_servers
+        For Each serv As GALLETO.DALSATIXHostingServer In hosting.m_servers
             With ListView1.Items.Add("FTP Site Manager")
                 .SubItems.Add(serv.host)
                 .SubItems.Add(serv.port.ToString)
@@ -52,9 +52,9 @@ Public Class FormImportedConnections
                 .Tag = serv
             End With
         Next
-        soft.m_servers = New ArrayList
-        soft.FetchWebSolutions()
-        For Each serv As GALLETO.DALSATIXHostingServer In soft.m_servers
+        hosting.m_servers = New ArrayList
+        hosting.FetchWebSolutions()
+        For Each serv As GALLETO.DALSATIXHostingServer In hosting.m_servers
             With ListView1.Items.Add("Web Solution")
                 .SubItems.Add(serv.host)
                 .SubItems.Add(serv.port.ToString)
