@@ -208,7 +208,7 @@ Partial Public Class DALSATIXHosting
             ' The creation date is stored as "yyyy-MM-dd". The time part is lost.
             subKey.SetValue("creationDate", serv.creationDate.ToString("yyyy-MM-dd"))
             subKey.Close()
-            i += +1
+            i += 1
         Next
         rKey.Close()
         Dim kernel As LMHypKernelWrp10.CLMKernel
