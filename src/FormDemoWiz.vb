@@ -112,7 +112,7 @@ Public Class FormDemoWiz
         Else
             ' Any success entry containing "true" counts as success; anything else is reported
             ' with the server's message.
-            If arrayOfResponses(iIndexOfControl).ToString.Contains("true") = True Then
+            If arrayOfResponses(iIndexOfControl).Contains("true") = True Then
                 MsgBox(m_resman.GetString("RES_DOMAIN_SUCCESS"), MsgBoxStyle.Information)
             Else
                 iIndexOfControl = arrayOfResponses.LocateTag("message")
