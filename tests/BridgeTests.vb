@@ -1,4 +1,4 @@
-''' <summary>Jobs 4, 6 and 7: the vendor's bridge, its web solutions and demo hostings; its reply reader.</summary>
+''' <summary>The vendor's bridge, its web solutions and demo hostings; its reply reader.</summary>
 Public Class BridgeTests
     Private Shared ReadOnly Strings As New Resources.ResourceManager("GALLETO.strings", GetType(FormMain2).Assembly)
 

@@ -1,4 +1,4 @@
-''' <summary>Jobs 3, 5 and 8: the connection editor, the import dialog, the vendor's pages.</summary>
+''' <summary>The connection editor, the import dialog, the vendor's pages.</summary>
 Public Class ConnectionTests
     Private Shared ReadOnly Strings As New Resources.ResourceManager("GALLETO.strings", GetType(FormMain2).Assembly)
 

@@ -1,4 +1,4 @@
-''' <summary>Job 1 and job 2: the upload dialog as LMUploader opens it, the FTP upload, the saved list.</summary>
+''' <summary>The upload dialog as LMUploader opens it, the FTP upload, the saved list.</summary>
 Public Class UploaderTests
     Private Shared Function Server(name As String, host As String, password As String, folder As String, type As ConnectionType, created As Date) As DALSATIXHostingServer
         Return New DALSATIXHostingServer(name, name.ToLower() & ".example", host, 21, "galleto", password, folder, "public_html", type, created)
